@@ -52,7 +52,7 @@ Partial Public Class Form1
     Dim as_last_region_filename As String
 
     Dim as_playing_animation As Boolean
-    Dim as_grid_size As Integer
+    Dim as_grid_size As Integer = 5
 
     ''' <summary>
     ''' Both bounds are inclusive: clamp(300, 0, 256) gives 256 and clamp(-5, 0, 256) gives 0.
@@ -98,6 +98,7 @@ Partial Public Class Form1
         as__reset_animation_list()
 
         GlobalVars.gridPen = New Pen(Color.Lime, 1)
+        hilight_brush = New SolidBrush(Color.FromArgb(90, 128, 192, 255))
     End Sub
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         savePreferences()
@@ -179,9 +180,9 @@ Partial Public Class Form1
     Public Function ExtractFileName(ByVal PathFileName As String) As String
 
         Dim n As Integer, StartPos As Integer = 0
-        ' A backslash at position 0 counts as not found, so "\x.png" is returned unchanged.
+        ' A separator at position 0 counts as not found, so "\x.png" is returned unchanged.
         ' Example: "C:\art\hero.png" gives "hero.png".
-        n = PathFileName.LastIndexOf("\")
+        n = PathFileName.LastIndexOf(Path.DirectorySeparatorChar)
         If n > 0 Then
             Return PathFileName.Substring(n + 1)
         End If
@@ -190,9 +191,9 @@ Partial Public Class Form1
 
     Public Function ExtractPathName(ByVal PathFileName As String) As String
         Dim n As Integer, StartPos As Integer = 0
-        ' Example: "C:\art\hero.png" gives "C:\art". With no backslash the result is an empty
+        ' Example: "C:\art\hero.png" gives "C:\art". With no separator the result is an empty
         ' string, not the input.
-        n = PathFileName.LastIndexOf("\")
+        n = PathFileName.LastIndexOf(Path.DirectorySeparatorChar)
         If n > 0 Then
             Return PathFileName.Substring(0, n)
         End If
@@ -362,7 +363,7 @@ Partial Public Class Form1
             While gx < as_atlas_Surface.Width
                 P1.X = gx
                 P2.X = gx
-                e.Graphics.DrawLine(grid_pen, P1, P2)
+                e.Graphics.DrawLine(GlobalVars.gridPen, P1, P2)
                 gx += len
             End While
 
@@ -372,7 +373,7 @@ Partial Public Class Form1
             While gy < as_atlas_Surface.Height
                 P1.Y = gy
                 P2.Y = gy
-                e.Graphics.DrawLine(grid_pen, P1, P2)
+                e.Graphics.DrawLine(GlobalVars.gridPen, P1, P2)
                 gy += len
             End While
 
@@ -1310,10 +1311,10 @@ Partial Public Class Form1
         Dim an = GlobalVars.as_selected_animation
 
         GlobalVars.as_playback_counter = selected
-        as_playback_Label.Text = "1/" + CType(GlobalVars.as_animation_count_Buffer(an), String)
+        as_playback_Label.Text = CType(selected + 1, String) + "/" + CType(GlobalVars.as_animation_count_Buffer(an), String)
         as_playback_Surface.Invalidate()
         GlobalVars.as_selected_frame = selected
-        as_selected_frame_Label.Text = "1/" + CType(GlobalVars.as_animation_count_Buffer(an), String)
+        as_selected_frame_Label.Text = CType(selected + 1, String) + "/" + CType(GlobalVars.as_animation_count_Buffer(an), String)
 
         ' From here, selected holds a region index, not a frame index.
         selected = GlobalVars.as_animation_frame_Buffer(an * 64 + selected)
@@ -1776,7 +1777,7 @@ Partial Public Class Form1
         GlobalVars.regionHeight = Convert.ToInt32(as_y_slice_value_Numeric.Value)
         GlobalVars.regionWidth = Convert.ToInt32(as_x_slice_value_Numeric.Value)
 
-        GlobalVars.sliceDirection = 1
+        GlobalVars.sliceDirection = 0
 
         as__slice_all_vertically()
 
@@ -1789,7 +1790,7 @@ Partial Public Class Form1
         GlobalVars.regionHeight = Convert.ToInt32(as_y_slice_value_Numeric.Value)
         GlobalVars.regionWidth = Convert.ToInt32(as_x_slice_value_Numeric.Value)
 
-        GlobalVars.sliceDirection = 0
+        GlobalVars.sliceDirection = 1
 
         as__slice_all_horizontally()
 
