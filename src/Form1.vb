@@ -597,7 +597,7 @@ Partial Public Class Form1
             yp = yp + GlobalVars.as_atlas_regions(y * 6 + 3) + 1
             count += 1
             y += 1
-        Loop Until yp >= as_regions_Surface.Height Or GlobalVars.as_atlas_regions(y * 6 + 2) = 0
+        Loop Until yp >= as_regions_Surface.Height Or GlobalVars.as_atlas_regions(y * 6 + 2) = 0 Or y >= GlobalVars.as_region_count
 
         GlobalVars.as_visible_region_count = count
         as_regions_VScrollBar.Value = as_regions_VScrollBar.Minimum
