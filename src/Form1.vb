@@ -1193,7 +1193,7 @@ Partial Public Class Form1
                     yp = 0
                     For i = as_frames_VScrollBar.Value To GlobalVars.as_selected_frame - 1
                         v = GlobalVars.as_animation_frame_Buffer(fx)
-                        yp = yp + GlobalVars.as_atlas_regions(v * 6 + 2) + 1
+                        yp = yp + GlobalVars.as_atlas_regions(v * 6 + 3) + 1
                     Next
 
                     iw = clamp(GlobalVars.as_atlas_regions(v * 6 + 2), 0, 256)

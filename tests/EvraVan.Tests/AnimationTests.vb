@@ -67,6 +67,21 @@ Public Class AnimationTests
     End Sub
 
     <Fact>
+    Public Sub TheFrameHighlightStepsByRowHeightWhenRegionsAreNotSquare()
+        Run(Sub()
+                Dim form = StartWithAtlas(MakeAtlas(256, 128))
+                form.as_x_slice_value_Numeric.Value = 32
+                form.Button16.PerformClick()
+                AddFrames(form, 0, 1, 2)
+                Mouse(form.as_frames_Surface, "MouseUp", 10, 2 * 65 + 10)
+                ' Regions are 32x64 now: frame 2 shows region 1 at (0,64), frame 3 region 2 at (32,0).
+                Dim frames = Draw(form.as_frames_Surface)
+                Assert.Equal(Cell(0, 2).ToArgb(), frames.GetPixel(10, 65 + 10).ToArgb())
+                Assert.NotEqual(Cell(1, 0).ToArgb(), frames.GetPixel(10, 2 * 65 + 10).ToArgb())
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub FrameListScrollbarScrollsTheFrames()
         Run(Sub()
                 Dim form = StartWithAtlas(MakeAtlas(256, 128))
