@@ -43,7 +43,7 @@ Friend Module Ui
     End Function
 
     ''' <summary>
-    ''' Hands the next modal dialog to respond once it has been up for 400 ms: Mono's file dialog lists its folder
+    ''' Hands the next modal dialog to respond once it has been up for a second: Mono's file dialog lists its folder
     ''' on a second thread first, and closing it before that is done deadlocks.
     ''' </summary>
     Public Function Answer(respond As Action(Of Form)) As IDisposable
@@ -53,7 +53,7 @@ Friend Module Ui
                                    Dim dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
                                    If dialog Is Nothing Then Return
                                    ticks += 1
-                                   If ticks < 8 Then Return
+                                   If ticks < 20 Then Return
                                    timer.Dispose()
                                    respond(dialog)
                                End Sub
