@@ -20,8 +20,7 @@ Public Class AnimationTests
         Run(Sub()
                 Dim form = StartWithAtlas(MakeAtlas(256, 128))
                 AddFrames(form, 0, 2, 4)
-                form.as_animation_name_TextBox.Text = "walk"
-                Raise(form.as_animation_name_TextBox, "OnKeyUp", New KeyEventArgs(Keys.Enter))
+                Rename(form, "walk")
                 form.as_animation_loops_CheckBox.Checked = True
                 form.speedBar.Value = 4
                 Raise(form.speedBar, "OnScroll", EventArgs.Empty)

@@ -26,7 +26,7 @@ Public Class AtlasTests
                        End Sub)
                 form.ToolStripButton15.PerformClick()
                 Assert.Equal("Load Texture Atlas", caption)
-                Assert.False(EvraVan.GlobalVars.as_atlas_loaded AndAlso form.as_atlas_Surface.Enabled)
+                Assert.False(form.as_atlas_Surface.Enabled)
             End Sub)
     End Sub
 

@@ -34,8 +34,7 @@ Public Class FileTests
                 AddFrames(form, 0, 2, 4)
                 ' Animation 1 is renamed but has no frames, so it is not written.
                 form.as_animations_List.SelectedIndex = 1
-                form.as_animation_name_TextBox.Text = "idle"
-                Raise(form.as_animation_name_TextBox, "OnKeyUp", New KeyEventArgs(Keys.Enter))
+                Rename(form, "idle")
                 Dim lines = File.ReadAllLines(Save(form, atlas))
                 Assert.Equal({"ANIMATION=0,0,False,1,3,0,2,4,"}.Concat(Regions), lines)
             End Sub)
@@ -86,8 +85,7 @@ Public Class FileTests
                 Dim form = StartWithAtlas(atlas)
                 form.as_animations_List.SelectedIndex = 2
                 AddFrames(form, 1, 3)
-                form.as_animation_name_TextBox.Text = "jump"
-                Raise(form.as_animation_name_TextBox, "OnKeyUp", New KeyEventArgs(Keys.Enter))
+                Rename(form, "jump")
                 Mouse(form.as_frames_Surface, "MouseUp", 10, 65 + 10)
                 form.offsetXBar.Value = -5
                 Raise(form.offsetXBar, "OnScroll", EventArgs.Empty)

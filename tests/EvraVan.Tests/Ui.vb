@@ -139,6 +139,12 @@ Friend Module Ui
         Return form
     End Function
 
+    ''' <summary>Types the name into the name box and presses Enter.</summary>
+    Public Sub Rename(form As Form1, name As String)
+        form.as_animation_name_TextBox.Text = name
+        Raise(form.as_animation_name_TextBox, "OnKeyUp", New KeyEventArgs(Keys.Enter))
+    End Sub
+
     ''' <summary>Double-clicks rows of the region list (65 pixels each at a 64 slice), adding each region as a frame.</summary>
     Public Sub AddFrames(form As Form1, ParamArray rows As Integer())
         For Each row In rows
