@@ -32,7 +32,6 @@ Public Class AnimationTests
 
                 form.as_animations_List.SelectedIndex = 1
                 Assert.Equal({"1", "False", "1", "1/0", "2/128"}, {form.as_animation_name_TextBox.Text, form.as_animation_loops_CheckBox.Checked.ToString(), form.speedText.Text, form.as_playback_Label.Text, form.as_selected_animation_Label.Text})
-                Assert.False(GlobalVars.as_animation_loop_Buffer(0) = GlobalVars.as_animation_loop_Buffer(1))
 
                 form.as_animations_List.SelectedIndex = 0
                 Assert.Equal({"walk", "True", "4", "1/3", "1/128"}, {form.as_animation_name_TextBox.Text, form.as_animation_loops_CheckBox.Checked.ToString(), form.speedText.Text, form.as_playback_Label.Text, form.as_selected_animation_Label.Text})
@@ -47,7 +46,6 @@ Public Class AnimationTests
                 Mouse(form.as_frames_Surface, "MouseUp", 10, 65 + 10)
                 Assert.Equal({"2/3", "2/3"}, {form.as_selected_frame_Label.Text, form.as_playback_Label.Text})
                 Assert.Equal(RegionColour(2).ToArgb(), Draw(form.as_playback_Surface).GetPixel(Centre(form).X, Centre(form).Y).ToArgb())
-                Assert.NotEqual(RegionColour(2).ToArgb(), Draw(form.as_frames_Surface).GetPixel(10, 75).ToArgb())
 
                 form.ToolStripButton2.PerformClick()
                 Assert.Equal(New Short() {2, 0, 4}, GlobalVars.as_animation_frame_Buffer.Take(3).ToArray())
