@@ -821,7 +821,7 @@ Partial Public Class Form1
                 Next
                 'reduce animation count
                 GlobalVars.as_animation_count_Buffer(an) -= 1
-                GlobalVars.as_selected_frame -= 1
+                If sf > 0 Then GlobalVars.as_selected_frame -= 1
             End If
             as__recalculate_number_of_visible_frames()
             as_frames_Surface.Invalidate()

@@ -60,6 +60,9 @@ Public Class AnimationTests
                 form.ToolStripButton4.PerformClick()
                 Assert.Equal(2, GlobalVars.as_animation_count_Buffer(0))
                 Assert.Equal(New Short() {4, 2}, GlobalVars.as_animation_frame_Buffer.Take(2).ToArray())
+                form.ToolStripButton4.PerformClick()
+                Assert.Equal(1, GlobalVars.as_animation_count_Buffer(0))
+                Assert.Equal(2S, GlobalVars.as_animation_frame_Buffer(0))
             End Sub)
     End Sub
 
