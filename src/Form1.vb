@@ -558,7 +558,7 @@ Partial Public Class Form1
                 ' Turns the visible row number into an absolute region index by adding the scroll
                 ' top.
                 region += as_regions_VScrollBar.Value
-                If region > GlobalVars.as_region_count Then
+                If region >= GlobalVars.as_region_count Then
                     region = GlobalVars.as_region_count - 1
                 End If
 
@@ -878,7 +878,7 @@ Partial Public Class Form1
                 Loop Until yy < yp Or region = GlobalVars.as_region_count - 1
 
                 region += as_regions_VScrollBar.Value
-                If region > GlobalVars.as_region_count Then
+                If region >= GlobalVars.as_region_count Then
                     region = GlobalVars.as_region_count - 1
                 End If
 
@@ -892,13 +892,16 @@ Partial Public Class Form1
                 ox = GlobalVars.as_atlas_regions(region * 6 + 4)
                 oy = GlobalVars.as_atlas_regions(region * 6 + 5)
 
-                as_region_info_Label.Text = CType(GlobalVars.as_selected_region + 1, String) + "/" + CType(GlobalVars.as_region_count + 1, String)
+                as_region_info_Label.Text = CType(GlobalVars.as_selected_region + 1, String) + "/" + CType(GlobalVars.as_region_count, String)
 
                 Dim an = GlobalVars.as_selected_animation
-                ' The new frame goes in the first unused slot of the animation's 64-slot block.
-                Dim n2 = (an * 64) + GlobalVars.as_animation_count_Buffer(an)
-                GlobalVars.as_animation_frame_Buffer(n2) = CShort(region)
-                GlobalVars.as_animation_count_Buffer(an) += 1
+                ' The new frame goes in the first unused slot of the animation's 64-slot block; a full
+                ' block takes no more.
+                If GlobalVars.as_animation_count_Buffer(an) < GlobalVars.MAX_FRAMESPERANIM Then
+                    Dim n2 = (an * 64) + GlobalVars.as_animation_count_Buffer(an)
+                    GlobalVars.as_animation_frame_Buffer(n2) = CShort(region)
+                    GlobalVars.as_animation_count_Buffer(an) += 1
+                End If
 
 
                 as_selected_frame_Label.Text = CType(GlobalVars.as_selected_frame + 1, String) + "/" + CType(GlobalVars.as_animation_count_Buffer(an), String)

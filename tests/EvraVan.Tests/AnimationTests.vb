@@ -12,6 +12,25 @@ Public Class AnimationTests
                 Dim frames = Draw(form.as_frames_Surface)
                 Assert.Equal(RegionColour(2).ToArgb(), frames.GetPixel(10, 75).ToArgb())
                 Assert.Equal(RegionColour(4).ToArgb(), frames.GetPixel(10, 140).ToArgb())
+
+                ' A full animation takes no 65th frame, so the next animation's frames stay.
+                form.as_animations_List.SelectedIndex = 1
+                AddFrames(form, 5)
+                form.as_animations_List.SelectedIndex = 0
+                AddFrames(form, Enumerable.Repeat(1, 62).ToArray())
+                Assert.Equal(64, GlobalVars.as_animation_count_Buffer(0))
+                Assert.Equal(5S, GlobalVars.as_animation_frame_Buffer(64))
+
+                ' Just below the last row of the 32 regions at 32, scrolled to the end, adds the last region.
+                form.as_animations_List.SelectedIndex = 2
+                form.ComboBox2.SelectedIndex = 3
+                form.Button16.PerformClick()
+                For Each top In {5, 17}
+                    form.as_regions_VScrollBar.Value = top
+                    Raise(form.as_regions_VScrollBar, "OnScroll", New ScrollEventArgs(ScrollEventType.LargeIncrement, top))
+                Next
+                Mouse(form.as_regions_Surface, "MouseDoubleClick", 10, 15 * 33 - 1)
+                Assert.Equal(31S, GlobalVars.as_animation_frame_Buffer(2 * 64))
             End Sub)
     End Sub
 
