@@ -1064,7 +1064,7 @@ Partial Public Class Form1
         If e.Button = Windows.Forms.MouseButtons.Left Then
             Dim an = GlobalVars.as_selected_animation
             If GlobalVars.as_animation_count_Buffer(an) > 0 Then
-                Dim fl As Integer = (GlobalVars.as_animation_frame_Buffer(an * 64)) + as_frames_VScrollBar.Value
+                Dim fl As Integer = (an * 64) + as_frames_VScrollBar.Value
                 Dim yy As Integer
                 Dim pos As Point = as_frames_Surface.PointToClient(Cursor.Position)
                 yy = pos.Y
@@ -1078,7 +1078,7 @@ Partial Public Class Form1
                         Exit Do
                     End If
                     If (yy > as_frames_Surface.Height) Then
-                        n = GlobalVars.as_frame_count - as_frames_VScrollBar.Value
+                        n = GlobalVars.as_animation_count_Buffer(an) - as_frames_VScrollBar.Value
                         Exit Do
                     End If
                     n += 1
@@ -1182,22 +1182,23 @@ Partial Public Class Form1
 
                         v = as_frames_VScrollBar.Value
 
-                        h = GlobalVars.as_atlas_regions(v * 6 + 3)
+                        h = GlobalVars.as_atlas_regions(GlobalVars.as_animation_frame_Buffer(an * 64 + v) * 6 + 3)
                         Do
                             P1.Y = h
                             P2.Y = h
                             e.Graphics.DrawLine(GlobalVars.gridPen, P1, P2)
                             v = v + 1
                             remaining -= 1
-                            h = h + GlobalVars.as_atlas_regions(v * 6 + 3) + 1
+                            h = h + GlobalVars.as_atlas_regions(GlobalVars.as_animation_frame_Buffer(an * 64 + v) * 6 + 3) + 1
                         Loop Until h > as_frames_Surface.Height Or remaining <= 1
                     End If
 
                     yp = 0
                     For i = as_frames_VScrollBar.Value To GlobalVars.as_selected_frame - 1
-                        v = GlobalVars.as_animation_frame_Buffer(fx)
+                        v = GlobalVars.as_animation_frame_Buffer(an * 64 + i)
                         yp = yp + GlobalVars.as_atlas_regions(v * 6 + 3) + 1
                     Next
+                    v = GlobalVars.as_animation_frame_Buffer(an * 64 + GlobalVars.as_selected_frame)
 
                     iw = clamp(GlobalVars.as_atlas_regions(v * 6 + 2), 0, 256)
                     w = clamp(GlobalVars.as_atlas_regions(v * 6 + 3), 0, 256)

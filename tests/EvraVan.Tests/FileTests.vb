@@ -61,6 +61,13 @@ Public Class FileTests
                 Assert.Equal(8, GlobalVars.as_region_count)
                 Assert.Equal(New Short() {0, 64, 64, 64}, GlobalVars.as_atlas_regions.Skip(6).Take(4).ToArray())
                 Assert.Equal("1/3", form.as_playback_Label.Text)
+
+                ' Rows of loaded regions 16, 32 and 64 high: a click at 60 is on the third frame.
+                IO.File.WriteAllLines(file, {"ANIMATION=0,a,False,1,3,1,1,1,", "ANIMATION=1,b,False,1,3,2,0,1,", "REGION=0,0,64,32,0,0,", "REGION=0,64,64,64,0,0,", "REGION=64,0,64,16,0,0,"})
+                LoadAnimations(form, file)
+                form.as_animations_List.SelectedIndex = 1
+                Mouse(form.as_frames_Surface, "MouseUp", 10, 60)
+                Assert.Equal("3/3", form.as_selected_frame_Label.Text)
             End Sub)
     End Sub
 
