@@ -1222,7 +1222,7 @@ Partial Public Class Form1
         count += 1
 
         ' Playback wraps to frame 0 after the last frame, whether or not the loop flag is set.
-        If count = GlobalVars.as_animation_count_Buffer(anim) Then
+        If count >= GlobalVars.as_animation_count_Buffer(anim) Then
             count = 0
         End If
 
@@ -1280,8 +1280,8 @@ Partial Public Class Form1
         If GlobalVars.as_animation_count_Buffer(GlobalVars.as_selected_animation) > 0 Then
             ' One full cycle lasts about 1000 / speed ms. Example: 8 frames at speed 2 gives 1000
             ' \ 8 = 125, then 125 / 2 = 62.5, which is rounded to 62 when stored in the Integer
-            ' interval.
-            as_Timer.Interval = (1000 \ GlobalVars.as_animation_count_Buffer(GlobalVars.as_selected_animation)) / speedBar.Value
+            ' interval. It is at least 1 ms, which the timer needs.
+            as_Timer.Interval = Math.Max(1, (1000 \ GlobalVars.as_animation_count_Buffer(GlobalVars.as_selected_animation)) / speedBar.Value)
         End If
     End Sub
     Private Sub as_goto_first_frame_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles gotoFirstFrameButton.Click

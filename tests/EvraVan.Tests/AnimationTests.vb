@@ -54,6 +54,12 @@ Public Class AnimationTests
 
                 form.as_animations_List.SelectedIndex = 0
                 Assert.Equal({"walk", "True", "4", "1/3", "1/128"}, {form.as_animation_name_TextBox.Text, form.as_animation_loops_CheckBox.Checked.ToString(), form.speedText.Text, form.as_playback_Label.Text, form.as_selected_animation_Label.Text})
+
+                ' 64 frames at the top speed still give the timer an interval.
+                AddFrames(form, Enumerable.Repeat(0, 61).ToArray())
+                form.speedBar.Value = 32
+                Raise(form.speedBar, "OnScroll", EventArgs.Empty)
+                Assert.Equal(1, form.as_Timer.Interval)
             End Sub)
     End Sub
 
@@ -147,6 +153,15 @@ Public Class AnimationTests
                 End While
                 ' The label counts the frames from the first tick on.
                 Assert.Equal({"1/0", "2/3", "3/3", "1/3"}, seen)
+                ' An empty animation selected during playback stays on its first frame.
+                form.as_animations_List.SelectedIndex = 1
+                until = Date.Now.AddSeconds(1)
+                While Date.Now < until
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(10)
+                End While
+                Assert.Equal("1/0", form.as_playback_Label.Text)
+                form.as_animations_List.SelectedIndex = 0
                 form.playPauseButton.PerformClick()
                 Assert.False(form.as_Timer.Enabled)
 
