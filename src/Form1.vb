@@ -1638,14 +1638,13 @@ Partial Public Class Form1
                         Next
                         ' Keys are list names. Two animations with the same name give duplicate
                         ' keys in the object.
-                        sb.Append("""" & as_animations_List.Items(ix) & """:" & js.Serialize(animation) & ",")
+                        sb.Append(js.Serialize(as_animations_List.Items(ix).ToString()) & ":" & js.Serialize(animation) & ",")
 
                     End If
                 Next
 
-                ' Drops the last character, which is the comma after the final animation entry
-                ' when at least one was written.
-                sb.Remove(sb.Length - 1, 1)
+                ' Drops the comma after the final animation entry when at least one was written.
+                If sb.Chars(sb.Length - 1) = ","c Then sb.Remove(sb.Length - 1, 1)
                 sb.Append("}}")
 
                 myfile.WriteLine(sb)
@@ -1678,7 +1677,7 @@ Partial Public Class Form1
                 as_last_animation_filename = ExtractFileName(OpenFileDialog1.FileName)
                 as_filename = OpenFileDialog1.FileName
 
-                Dim myfile As StreamReader = File.OpenText(as_filename)
+                Using myfile As StreamReader = File.OpenText(as_filename)
 
                 ' Every animation is reset first, so animations missing from the file come back
                 ' empty, non-looping, at speed 1, and named by index.
@@ -1744,6 +1743,7 @@ Partial Public Class Form1
                 ' The list was just cleared, so setting index 0 changes the selection and raises
                 ' SelectedIndexChanged, which refreshes every panel for animation 0.
                 as_animations_List.SelectedIndex = 0
+                End Using
 
             Catch ex As Exception
                 MsgBox(ex.Message)
