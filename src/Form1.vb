@@ -670,11 +670,9 @@ Partial Public Class Form1
 
                         Dim P1 As Point = New Point(0, 0)
                         Dim P2 As Point = New Point(as_regions_Surface.Width, 0)
-                        Dim x As Integer = 0
                         Dim y As Integer = 0
 
                         'Draw Regions
-                        x = 0
                         Dim ix = 0
                         Dim iw = 0
                         y = 0
@@ -686,12 +684,12 @@ Partial Public Class Form1
                             ' Sizes are clamped to 256 because the list surfaces are 256 pixels
                             ' wide.
                             iw = clamp(GlobalVars.as_atlas_regions(ty * 6 + 2), 0, 256)
-                            x = clamp(GlobalVars.as_atlas_regions(ty * 6 + 3), 0, 256)
+                            h = clamp(GlobalVars.as_atlas_regions(ty * 6 + 3), 0, 256)
 
-                            src = New Rectangle(ix, y, iw, x)
+                            src = New Rectangle(ix, y, iw, h)
                             ' The on-screen y comes from the positions computed for the current
                             ' scroll, so this must run after a recalculation.
-                            dest = New Rectangle(0, GlobalVars.regionYPositions(ty), iw, x)
+                            dest = New Rectangle(0, GlobalVars.regionYPositions(ty), iw, h)
                             e.Graphics.DrawImage(GlobalVars.as_atlas_image, dest, src, GraphicsUnit.Pixel)
                             ty += 1
 
@@ -718,9 +716,8 @@ Partial Public Class Form1
                             epp = epp + GlobalVars.as_atlas_regions(attp * 6 + 3) + 1
                         Next
 
-                        x = GlobalVars.as_selected_region
-                        w = clamp(GlobalVars.as_atlas_regions(x * 6 + 2), 0, 256)
-                        h = clamp(GlobalVars.as_atlas_regions(x * 6 + 3), 0, 256)
+                        w = clamp(GlobalVars.as_atlas_regions(GlobalVars.as_selected_region * 6 + 2), 0, 256)
+                        h = clamp(GlobalVars.as_atlas_regions(GlobalVars.as_selected_region * 6 + 3), 0, 256)
 
                         dest = New Rectangle(0, epp, w, h)
                         e.Graphics.FillRectangle(hilight_brush, dest)
@@ -918,7 +915,7 @@ Partial Public Class Form1
 
 
     'Sets the region offsets of the selected frame
-    Private Sub TrackBar2_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles offsetXBar.Scroll
+    Private Sub offsetXBar_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles offsetXBar.Scroll
 
 
         offsetXText.Text = offsetXBar.Value
@@ -936,7 +933,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub TrackBar3_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles offsetYBar.Scroll
+    Private Sub offsetYBar_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles offsetYBar.Scroll
 
 
         offsetYText.Text = offsetYBar.Value
@@ -1068,11 +1065,11 @@ Partial Public Class Form1
                 Dim yy As Integer
                 Dim pos As Point = as_frames_Surface.PointToClient(Cursor.Position)
                 yy = pos.Y
-                Dim y As Integer
-                y = GlobalVars.as_animation_frame_Buffer(fl)
+                Dim region As Integer
+                region = GlobalVars.as_animation_frame_Buffer(fl)
                 Dim n As Integer = 0
 
-                Dim yp As Integer = GlobalVars.as_atlas_regions(y * 6 + 3)
+                Dim yp As Integer = GlobalVars.as_atlas_regions(region * 6 + 3)
                 Do
                     If (yy < yp) Then
                         Exit Do
@@ -1084,8 +1081,8 @@ Partial Public Class Form1
                     n += 1
 
 
-                    y = GlobalVars.as_animation_frame_Buffer(fl + n)
-                    yp = yp + GlobalVars.as_atlas_regions(y * 6 + 3) + 1
+                    region = GlobalVars.as_animation_frame_Buffer(fl + n)
+                    yp = yp + GlobalVars.as_atlas_regions(region * 6 + 3) + 1
                 Loop While yy >= yp
 
                 n += as_frames_VScrollBar.Value
@@ -1096,12 +1093,12 @@ Partial Public Class Form1
 
                 GlobalVars.as_selected_frame = n
                 as_selected_frame_Label.Text = CType(GlobalVars.as_selected_frame + 1, String) + "/" + CType(GlobalVars.as_animation_count_Buffer(an), String)
-                Dim x, ox, oy As Integer
-                n = GlobalVars.as_animation_frame_Buffer((an * 64) + n)
-                ox = GlobalVars.as_atlas_regions(n * 6 + 4)
+                Dim ox, oy As Integer
+                region = GlobalVars.as_animation_frame_Buffer((an * 64) + n)
+                ox = GlobalVars.as_atlas_regions(region * 6 + 4)
                 offsetXBar.Value = ox
                 offsetXText.Text = ox
-                oy = GlobalVars.as_atlas_regions(n * 6 + 5)
+                oy = GlobalVars.as_atlas_regions(region * 6 + 5)
                 offsetYBar.Value = oy
                 offsetYText.Text = oy
 
@@ -1137,36 +1134,30 @@ Partial Public Class Form1
                     Dim src As Rectangle
                     Dim dest As Rectangle
                     Dim v As Integer
-                    Dim x As Integer
-                    Dim w As Integer, h As Integer
+                    Dim ih As Integer, y As Integer
                     Dim ix As Integer = 0
                     Dim iw As Integer = 0
                     Dim i As Integer
                     Dim fx As Integer
-                    x = 0
-                    h = 0
-                    w = 0
+                    y = 0
+                    ih = 0
                     iw = 0
 
 
                     ' Slot of the first visible frame: the animation's block plus the scroll top.
                     fx = an * 64 + as_frames_VScrollBar.Value
 
-                    x = 0
                     Dim yp As Integer = 0
                     For i = 0 To GlobalVars.as_visible_frames_count - 1
                         v = GlobalVars.as_animation_frame_Buffer(fx + i)
 
                         ix = GlobalVars.as_atlas_regions(v * 6 + 0)
-                        h = GlobalVars.as_atlas_regions(v * 6 + 1)
+                        y = GlobalVars.as_atlas_regions(v * 6 + 1)
                         iw = clamp(GlobalVars.as_atlas_regions(v * 6 + 2), 0, 256)
-                        w = clamp(GlobalVars.as_atlas_regions(v * 6 + 3), 0, 256)
-                        dest = New Rectangle(ix, h, iw, w)
-                        src = New Rectangle(0, yp, iw, w)
-                        ' The variable src holds the on-screen rectangle and dest holds the atlas
-                        ' rectangle. DrawImage takes the destination first, so the call draws
-                        ' atlas to screen.
-                        e.Graphics.DrawImage(GlobalVars.as_atlas_image, src, dest, GraphicsUnit.Pixel)
+                        ih = clamp(GlobalVars.as_atlas_regions(v * 6 + 3), 0, 256)
+                        src = New Rectangle(ix, y, iw, ih)
+                        dest = New Rectangle(0, yp, iw, ih)
+                        e.Graphics.DrawImage(GlobalVars.as_atlas_image, dest, src, GraphicsUnit.Pixel)
                         ' The row step uses the unclamped height, which keeps rows aligned with
                         ' the hit test in the MouseUp handler.
                         yp = yp + GlobalVars.as_atlas_regions(v * 6 + 3) + 1
@@ -1182,15 +1173,15 @@ Partial Public Class Form1
 
                         v = as_frames_VScrollBar.Value
 
-                        h = GlobalVars.as_atlas_regions(GlobalVars.as_animation_frame_Buffer(an * 64 + v) * 6 + 3)
+                        y = GlobalVars.as_atlas_regions(GlobalVars.as_animation_frame_Buffer(an * 64 + v) * 6 + 3)
                         Do
-                            P1.Y = h
-                            P2.Y = h
+                            P1.Y = y
+                            P2.Y = y
                             e.Graphics.DrawLine(GlobalVars.gridPen, P1, P2)
                             v = v + 1
                             remaining -= 1
-                            h = h + GlobalVars.as_atlas_regions(GlobalVars.as_animation_frame_Buffer(an * 64 + v) * 6 + 3) + 1
-                        Loop Until h > as_frames_Surface.Height Or remaining <= 1
+                            y = y + GlobalVars.as_atlas_regions(GlobalVars.as_animation_frame_Buffer(an * 64 + v) * 6 + 3) + 1
+                        Loop Until y > as_frames_Surface.Height Or remaining <= 1
                     End If
 
                     yp = 0
@@ -1201,9 +1192,9 @@ Partial Public Class Form1
                     v = GlobalVars.as_animation_frame_Buffer(an * 64 + GlobalVars.as_selected_frame)
 
                     iw = clamp(GlobalVars.as_atlas_regions(v * 6 + 2), 0, 256)
-                    w = clamp(GlobalVars.as_atlas_regions(v * 6 + 3), 0, 256)
+                    ih = clamp(GlobalVars.as_atlas_regions(v * 6 + 3), 0, 256)
 
-                    dest = New Rectangle(0, yp, iw, w)
+                    dest = New Rectangle(0, yp, iw, ih)
                     e.Graphics.FillRectangle(hilight_brush, dest)
                 End If
             End If
@@ -1757,7 +1748,7 @@ Partial Public Class Form1
 #Region "*BUILDER INITIAL MANUAL ENTRY"
     '******************************************************************************
     'Form Manipulation
-    Private Sub TrackBar1_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles speedBar.Scroll
+    Private Sub speedBar_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles speedBar.Scroll
         'SET ANIMATION SPEED
         speedText.Text = CStr(speedBar.Value)
 
