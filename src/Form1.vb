@@ -57,7 +57,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Both bounds are inclusive: clamp(300, 0, 256) gives 256 and clamp(-5, 0, 256) gives 0.
     ''' </summary>
-    Public Function clamp(ByVal val As Integer, ByVal min As Integer, ByVal max As Integer)
+    Public Function clamp(ByVal val As Integer, ByVal min As Integer, ByVal max As Integer) As Integer
         If val < min Then Return min
         If val > max Then Return max
         Return val
@@ -179,7 +179,7 @@ Partial Public Class Form1
     '**************************************************************************
     Public Function ExtractFileName(ByVal PathFileName As String) As String
 
-        Dim n As Integer, StartPos As Integer = 0
+        Dim n As Integer
         ' A separator at position 0 counts as not found, so "\x.png" is returned unchanged.
         ' Example: "C:\art\hero.png" gives "hero.png".
         n = PathFileName.LastIndexOf(Path.DirectorySeparatorChar)
@@ -190,7 +190,7 @@ Partial Public Class Form1
     End Function
 
     Public Function ExtractPathName(ByVal PathFileName As String) As String
-        Dim n As Integer, StartPos As Integer = 0
+        Dim n As Integer
         ' Example: "C:\art\hero.png" gives "C:\art". With no separator the result is an empty
         ' string, not the input.
         n = PathFileName.LastIndexOf(Path.DirectorySeparatorChar)
@@ -201,7 +201,7 @@ Partial Public Class Form1
     End Function
 
     Public Function StripFileNameExtension(ByVal PathFileName As String) As String
-        Dim n As Integer, StartPos As Integer = 0
+        Dim n As Integer
         ' The last dot anywhere in the path is used. So "C:\a.b\file" gives "C:\a", and a name
         ' with no dot gives an empty string.
         n = PathFileName.LastIndexOf(".")
@@ -276,7 +276,7 @@ Partial Public Class Form1
 
                 diff = GlobalVars.as_atlas_image.Height \ 64 - as_atlas_Surface.Height \ 64
                 If diff > 0 Then
-                    as_atlas_VScrollBar.Maximum = GlobalVars.as_atlas_image.Height \ 64 - as_atlas_Surface.Height \ 64
+                    as_atlas_VScrollBar.Maximum = diff
                     as_atlas_VScrollBar.Value = 0
                     as_atlas_VScrollBar.Enabled = True
                 End If
@@ -531,7 +531,6 @@ Partial Public Class Form1
                 yy = pos.Y
 
 
-                Dim y As Integer
                 Dim n As Integer = as_regions_VScrollBar.Value
 
                 Dim region As Integer = -1
@@ -564,13 +563,6 @@ Partial Public Class Form1
 
                 GlobalVars.as_selected_region = region
 
-                Dim x, w, ox, oy As Integer
-                x = GlobalVars.as_atlas_regions(region * 6 + 0)
-                yp = GlobalVars.as_atlas_regions(region * 6 + 1)
-                w = GlobalVars.as_atlas_regions(region * 6 + 2)
-                y = GlobalVars.as_atlas_regions(region * 6 + 3)
-                ox = GlobalVars.as_atlas_regions(region * 6 + 4)
-                oy = GlobalVars.as_atlas_regions(region * 6 + 5)
 
                 as_region_info_Label.Text = CType(GlobalVars.as_selected_region + 1, String) + "/" + CType(GlobalVars.as_region_count, String)
                 as_regions_Surface.Invalidate()
@@ -768,13 +760,12 @@ Partial Public Class Form1
         Dim sf = GlobalVars.as_selected_frame
         If sf > 0 Then
             Dim n = (an * 64) + sf
-            Dim i = n - 1
 
-            Dim a As Integer = GlobalVars.as_animation_frame_Buffer(n)
-            Dim b As Integer = GlobalVars.as_animation_frame_Buffer(n - 1)
+            Dim a As Short = GlobalVars.as_animation_frame_Buffer(n)
+            Dim b As Short = GlobalVars.as_animation_frame_Buffer(n - 1)
 
-            GlobalVars.as_animation_frame_Buffer(n) = CShort(b)
-            GlobalVars.as_animation_frame_Buffer(n - 1) = CShort(a)
+            GlobalVars.as_animation_frame_Buffer(n) = b
+            GlobalVars.as_animation_frame_Buffer(n - 1) = a
 
             as_frames_Surface.Invalidate()
             GlobalVars.as_selected_frame -= 1
@@ -788,13 +779,12 @@ Partial Public Class Form1
         ' animation's used frames.
         If sf < GlobalVars.as_animation_count_Buffer(an) - 1 Then
             Dim n = (an * 64) + sf
-            Dim i = n - 1
 
-            Dim a As Integer = GlobalVars.as_animation_frame_Buffer(n)
-            Dim b As Integer = GlobalVars.as_animation_frame_Buffer(n + 1)
+            Dim a As Short = GlobalVars.as_animation_frame_Buffer(n)
+            Dim b As Short = GlobalVars.as_animation_frame_Buffer(n + 1)
 
-            GlobalVars.as_animation_frame_Buffer(n) = CShort(b)
-            GlobalVars.as_animation_frame_Buffer(n + 1) = CShort(a)
+            GlobalVars.as_animation_frame_Buffer(n) = b
+            GlobalVars.as_animation_frame_Buffer(n + 1) = a
 
             as_frames_Surface.Invalidate()
             GlobalVars.as_selected_frame += 1
@@ -854,7 +844,6 @@ Partial Public Class Form1
                 yy = pos.Y
 
 
-                Dim y As Integer
                 Dim n As Integer = as_regions_VScrollBar.Value
 
                 Dim region As Integer = -1
@@ -881,13 +870,6 @@ Partial Public Class Form1
 
                 GlobalVars.as_selected_region = region
 
-                Dim x, w, ox, oy As Integer
-                x = GlobalVars.as_atlas_regions(region * 6 + 0)
-                yp = GlobalVars.as_atlas_regions(region * 6 + 1)
-                w = GlobalVars.as_atlas_regions(region * 6 + 2)
-                y = GlobalVars.as_atlas_regions(region * 6 + 3)
-                ox = GlobalVars.as_atlas_regions(region * 6 + 4)
-                oy = GlobalVars.as_atlas_regions(region * 6 + 5)
 
                 as_region_info_Label.Text = CType(GlobalVars.as_selected_region + 1, String) + "/" + CType(GlobalVars.as_region_count, String)
 
@@ -927,8 +909,6 @@ Partial Public Class Form1
         ' The bar range is -32 to 32, which fits the Short cast.
         Dim val As Integer = offsetXBar.Value
         GlobalVars.as_atlas_regions(region * 6 + 4) = CShort(val)
-        offsetXBar.Value = val
-        offsetXText.Text = val
         as_playback_Surface.Invalidate()
 
     End Sub
@@ -942,8 +922,6 @@ Partial Public Class Form1
 
         Dim val As Integer = offsetYBar.Value
         GlobalVars.as_atlas_regions(region * 6 + 5) = CShort(val)
-        offsetYBar.Value = val
-        offsetYText.Text = val
         as_playback_Surface.Invalidate()
 
     End Sub
@@ -1461,8 +1439,6 @@ Partial Public Class Form1
             If GlobalVars.as_animation_count_Buffer(an) > 0 Then
                 Dim ar As Integer = (an * 64) + GlobalVars.as_playback_counter
                 Dim ta As Integer = GlobalVars.as_animation_frame_Buffer(ar)
-                Dim x, y As Integer
-                Dim w, h As Integer
                 Dim ox, oy As Integer
                 Dim dest As Rectangle
                 Dim src As Rectangle
@@ -1508,7 +1484,6 @@ Partial Public Class Form1
 
                 Dim myfile As StreamWriter = File.CreateText(as_filename)
                 Dim sb As StringBuilder = New StringBuilder
-                Dim appline As String = ""
 
                 Dim a As Integer = 0
                 Dim dx As Integer = 0
@@ -1571,16 +1546,12 @@ Partial Public Class Form1
 
                 Dim myfile As StreamWriter = File.CreateText(as_filename)
                 Dim sb As StringBuilder = New StringBuilder
-                Dim appline As String = ""
-                Dim a As Integer = 0
 
                 Dim ftl As Boolean = True
 
                 ' options.vertical is false only when sliceDirection is 1.
                 If GlobalVars.sliceDirection = 1 Then ftl = False
 
-                Dim ox As Integer = as_x_slice_value_Numeric.TextAlign
-                Dim oy As Integer = as_y_slice_value_Numeric.TextAlign
 
 
                 Dim js As New JavaScriptSerializer()
@@ -1684,7 +1655,7 @@ Partial Public Class Form1
 
                 Dim sparent As Integer
                 Dim index As Integer
-                Dim td As Double
+                Dim td As Integer
 
                 Dim val As Integer = 0
                 Dim regionIndex As Integer
@@ -1707,8 +1678,8 @@ Partial Public Class Form1
                             GlobalVars.as_animation_speed_Buffer(index) = CByte(Int32.Parse(vals(3)))
                             GlobalVars.as_animation_count_Buffer(index) = CByte(Int32.Parse(vals(4)))
                             'animation loop speed count params precede the frames
-                            For td = 0 To CDbl(vals(4)) - 1
-                                GlobalVars.as_animation_frame_Buffer(CInt(sparent + td)) = CShort(Int32.Parse(vals(CInt(5 + td))))
+                            For td = 0 To CInt(vals(4)) - 1
+                                GlobalVars.as_animation_frame_Buffer(sparent + td) = CShort(Int32.Parse(vals(5 + td)))
                             Next
 
                         Case "REGION"
