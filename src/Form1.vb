@@ -87,7 +87,7 @@ Partial Public Class Form1
 
         ' All 128 animations start with no frames, not looping, and speed 1. Speed is a divisor of
         ' the timer interval and speedBar's minimum is also 1.
-        For i = 0 To 127
+        For i = 0 To GlobalVars.MAX_ANIMATIONS - 1
             GlobalVars.as_animation_count_Buffer(i) = 0
             GlobalVars.as_animation_loop_Buffer(i) = False
             GlobalVars.as_animation_speed_Buffer(i) = 1
@@ -218,7 +218,7 @@ Partial Public Class Form1
     '*****************************************************************************
 
     Private Sub as__reset_animation_list()
-        For i = 0 To 127
+        For i = 0 To GlobalVars.MAX_ANIMATIONS - 1
             as_animations_List.Items.Add(i)
         Next
         as_animations_List.SelectedIndex = 0
@@ -462,7 +462,7 @@ Partial Public Class Form1
                 GlobalVars.as_atlas_regions(n + 5) = 0
 
                 py += max_y
-                n += 6
+                n += GlobalVars.REGIONSIZE
             Next
         Next
 
@@ -504,7 +504,7 @@ Partial Public Class Form1
                 GlobalVars.as_atlas_regions(n + 5) = 0
 
                 px += max_x
-                n += 6
+                n += GlobalVars.REGIONSIZE
             Next
             py += max_y
         Next
@@ -537,7 +537,7 @@ Partial Public Class Form1
 
                 ' Rows are stacked from the scroll top, each h + 1 pixels tall, with one line
                 ' between rows. The first row ends at h without the extra pixel.
-                Dim yp As Integer = GlobalVars.as_atlas_regions(n * 6 + 3)
+                Dim yp As Integer = GlobalVars.as_atlas_regions(n * GlobalVars.REGIONSIZE + 3)
                 region = 0
                 Do
                     If (yy < yp) Then
@@ -551,7 +551,7 @@ Partial Public Class Form1
                     End If
                     n += 1
                     region += 1
-                    yp = yp + GlobalVars.as_atlas_regions(n * 6 + 3) + 1
+                    yp = yp + GlobalVars.as_atlas_regions(n * GlobalVars.REGIONSIZE + 3) + 1
                 Loop Until yy < yp Or region = GlobalVars.as_region_count - 1
 
                 ' Turns the visible row number into an absolute region index by adding the scroll
@@ -586,10 +586,10 @@ Partial Public Class Form1
             ' regionYPositions is indexed by absolute region number and holds the row's y on the
             ' surface for the current scroll.
             GlobalVars.regionYPositions(y) = CShort(yp)
-            yp = yp + GlobalVars.as_atlas_regions(y * 6 + 3) + 1
+            yp = yp + GlobalVars.as_atlas_regions(y * GlobalVars.REGIONSIZE + 3) + 1
             count += 1
             y += 1
-        Loop Until yp >= as_regions_Surface.Height Or GlobalVars.as_atlas_regions(y * 6 + 2) = 0 Or y >= GlobalVars.as_region_count
+        Loop Until yp >= as_regions_Surface.Height Or GlobalVars.as_atlas_regions(y * GlobalVars.REGIONSIZE + 2) = 0 Or y >= GlobalVars.as_region_count
 
         GlobalVars.as_visible_region_count = count
         as_regions_VScrollBar.Value = as_regions_VScrollBar.Minimum
@@ -617,7 +617,7 @@ Partial Public Class Form1
                 Do
                     GlobalVars.regionYPositions(i) = CShort(yp)
 
-                    yp = yp + GlobalVars.as_atlas_regions(i * 6 + 3) + 1
+                    yp = yp + GlobalVars.as_atlas_regions(i * GlobalVars.REGIONSIZE + 3) + 1
                     cnt += 1
                     i += 1
                     ' The loop stops when the surface is full or no regions remain below the
@@ -671,12 +671,12 @@ Partial Public Class Form1
                         Dim ty = as_regions_VScrollBar.Value
 
                         For n As Integer = 0 To textureCount - 1
-                            ix = GlobalVars.as_atlas_regions(ty * 6 + 0)
-                            y = GlobalVars.as_atlas_regions(ty * 6 + 1)
+                            ix = GlobalVars.as_atlas_regions(ty * GlobalVars.REGIONSIZE + 0)
+                            y = GlobalVars.as_atlas_regions(ty * GlobalVars.REGIONSIZE + 1)
                             ' Sizes are clamped to 256 because the list surfaces are 256 pixels
                             ' wide.
-                            iw = clamp(GlobalVars.as_atlas_regions(ty * 6 + 2), 0, 256)
-                            h = clamp(GlobalVars.as_atlas_regions(ty * 6 + 3), 0, 256)
+                            iw = clamp(GlobalVars.as_atlas_regions(ty * GlobalVars.REGIONSIZE + 2), 0, 256)
+                            h = clamp(GlobalVars.as_atlas_regions(ty * GlobalVars.REGIONSIZE + 3), 0, 256)
 
                             src = New Rectangle(ix, y, iw, h)
                             ' The on-screen y comes from the positions computed for the current
@@ -691,25 +691,25 @@ Partial Public Class Form1
                         ty = as_regions_VScrollBar.Value
                         ' A separator line is drawn at the bottom of each row, using the same h +
                         ' 1 spacing as the hit test.
-                        y = GlobalVars.as_atlas_regions(ty * 6 + 3)
+                        y = GlobalVars.as_atlas_regions(ty * GlobalVars.REGIONSIZE + 3)
                         Do
                             P1.Y = y
                             P2.Y = y
                             e.Graphics.DrawLine(GlobalVars.gridPen, P1, P2)
                             ty += 1
                             textureCount -= 1
-                            y += GlobalVars.as_atlas_regions(ty * 6 + 3) + 1
+                            y += GlobalVars.as_atlas_regions(ty * GlobalVars.REGIONSIZE + 3) + 1
                         Loop Until y > as_regions_Surface.Height Or textureCount <= 1
                         'HILIGHT
                         Dim epp As Integer = 0
                         ' The highlight y is the sum of the row heights from the scroll top up to
                         ' the selected region.
                         For attp As Integer = as_regions_VScrollBar.Value To GlobalVars.as_selected_region - 1
-                            epp = epp + GlobalVars.as_atlas_regions(attp * 6 + 3) + 1
+                            epp = epp + GlobalVars.as_atlas_regions(attp * GlobalVars.REGIONSIZE + 3) + 1
                         Next
 
-                        w = clamp(GlobalVars.as_atlas_regions(GlobalVars.as_selected_region * 6 + 2), 0, 256)
-                        h = clamp(GlobalVars.as_atlas_regions(GlobalVars.as_selected_region * 6 + 3), 0, 256)
+                        w = clamp(GlobalVars.as_atlas_regions(GlobalVars.as_selected_region * GlobalVars.REGIONSIZE + 2), 0, 256)
+                        h = clamp(GlobalVars.as_atlas_regions(GlobalVars.as_selected_region * GlobalVars.REGIONSIZE + 3), 0, 256)
 
                         dest = New Rectangle(0, epp, w, h)
                         e.Graphics.FillRectangle(hilight_brush, dest)
@@ -759,7 +759,7 @@ Partial Public Class Form1
         Dim an = GlobalVars.as_selected_animation
         Dim sf = GlobalVars.as_selected_frame
         If sf > 0 Then
-            Dim n = (an * 64) + sf
+            Dim n = (an * GlobalVars.MAX_FRAMESPERANIM) + sf
 
             Dim a As Short = GlobalVars.as_animation_frame_Buffer(n)
             Dim b As Short = GlobalVars.as_animation_frame_Buffer(n - 1)
@@ -778,7 +778,7 @@ Partial Public Class Form1
         ' The last frame cannot move down; the check stops a swap with the first slot past the
         ' animation's used frames.
         If sf < GlobalVars.as_animation_count_Buffer(an) - 1 Then
-            Dim n = (an * 64) + sf
+            Dim n = (an * GlobalVars.MAX_FRAMESPERANIM) + sf
 
             Dim a As Short = GlobalVars.as_animation_frame_Buffer(n)
             Dim b As Short = GlobalVars.as_animation_frame_Buffer(n + 1)
@@ -794,7 +794,7 @@ Partial Public Class Form1
         Dim an = GlobalVars.as_selected_animation
         If GlobalVars.as_animation_count_Buffer(an) > 0 Then
             Dim sf = GlobalVars.as_selected_frame
-            Dim n = (an * 64)
+            Dim n = (an * GlobalVars.MAX_FRAMESPERANIM)
 
             ' With one frame left, only the count drops to zero; the slot keeps its old value.
             If GlobalVars.as_animation_count_Buffer(an) = 1 Then
@@ -848,7 +848,7 @@ Partial Public Class Form1
 
                 Dim region As Integer = -1
 
-                Dim yp As Integer = GlobalVars.as_atlas_regions(n * 6 + 3)
+                Dim yp As Integer = GlobalVars.as_atlas_regions(n * GlobalVars.REGIONSIZE + 3)
                 region = 0
                 Do
                     If (yy < yp) Then
@@ -860,7 +860,7 @@ Partial Public Class Form1
                     End If
                     n += 1
                     region += 1
-                    yp = yp + GlobalVars.as_atlas_regions(n * 6 + 3) + 1
+                    yp = yp + GlobalVars.as_atlas_regions(n * GlobalVars.REGIONSIZE + 3) + 1
                 Loop Until yy < yp Or region = GlobalVars.as_region_count - 1
 
                 region += as_regions_VScrollBar.Value
@@ -877,7 +877,7 @@ Partial Public Class Form1
                 ' The new frame goes in the first unused slot of the animation's 64-slot block; a full
                 ' block takes no more.
                 If GlobalVars.as_animation_count_Buffer(an) < GlobalVars.MAX_FRAMESPERANIM Then
-                    Dim n2 = (an * 64) + GlobalVars.as_animation_count_Buffer(an)
+                    Dim n2 = (an * GlobalVars.MAX_FRAMESPERANIM) + GlobalVars.as_animation_count_Buffer(an)
                     GlobalVars.as_animation_frame_Buffer(n2) = CShort(region)
                     GlobalVars.as_animation_count_Buffer(an) += 1
                 End If
@@ -904,11 +904,11 @@ Partial Public Class Form1
 
         ' Offsets are stored on the region, not on the frame. Every frame in every animation that
         ' uses this region moves together.
-        Dim region = GlobalVars.as_animation_frame_Buffer(GlobalVars.as_selected_animation * 64 + GlobalVars.as_selected_frame)
+        Dim region = GlobalVars.as_animation_frame_Buffer(GlobalVars.as_selected_animation * GlobalVars.MAX_FRAMESPERANIM + GlobalVars.as_selected_frame)
 
         ' The bar range is -32 to 32, which fits the Short cast.
         Dim val As Integer = offsetXBar.Value
-        GlobalVars.as_atlas_regions(region * 6 + 4) = CShort(val)
+        GlobalVars.as_atlas_regions(region * GlobalVars.REGIONSIZE + 4) = CShort(val)
         as_playback_Surface.Invalidate()
 
     End Sub
@@ -918,10 +918,10 @@ Partial Public Class Form1
 
         offsetYText.Text = offsetYBar.Value
 
-        Dim region = GlobalVars.as_animation_frame_Buffer(GlobalVars.as_selected_animation * 64 + GlobalVars.as_selected_frame)
+        Dim region = GlobalVars.as_animation_frame_Buffer(GlobalVars.as_selected_animation * GlobalVars.MAX_FRAMESPERANIM + GlobalVars.as_selected_frame)
 
         Dim val As Integer = offsetYBar.Value
-        GlobalVars.as_atlas_regions(region * 6 + 5) = CShort(val)
+        GlobalVars.as_atlas_regions(region * GlobalVars.REGIONSIZE + 5) = CShort(val)
         as_playback_Surface.Invalidate()
 
     End Sub
@@ -941,12 +941,12 @@ Partial Public Class Form1
 
                 Dim r As Integer = 0
                 Dim yp As Integer = 0
-                Dim i = (an * 64) + as_frames_VScrollBar.Value
+                Dim i = (an * GlobalVars.MAX_FRAMESPERANIM) + as_frames_VScrollBar.Value
 
                 Do
 
                     r = GlobalVars.as_animation_frame_Buffer(i + cnt)
-                    yp = yp + GlobalVars.as_atlas_regions(r * 6 + 3) + 1
+                    yp = yp + GlobalVars.as_atlas_regions(r * GlobalVars.REGIONSIZE + 3) + 1
 
 
                     cnt += 1
@@ -1005,12 +1005,12 @@ Partial Public Class Form1
             GlobalVars.as_selected_frame = 0
             'REFRESH OFFSET DISPLAY
 
-            Dim region = GlobalVars.as_animation_frame_Buffer(GlobalVars.as_selected_animation * 64 + GlobalVars.as_selected_frame)
-            Dim val As Integer = GlobalVars.as_atlas_regions(region * 6 + 4)
+            Dim region = GlobalVars.as_animation_frame_Buffer(GlobalVars.as_selected_animation * GlobalVars.MAX_FRAMESPERANIM + GlobalVars.as_selected_frame)
+            Dim val As Integer = GlobalVars.as_atlas_regions(region * GlobalVars.REGIONSIZE + 4)
             offsetXBar.Value = val
             offsetXText.Text = val
 
-            val = GlobalVars.as_atlas_regions(region * 6 + 5)
+            val = GlobalVars.as_atlas_regions(region * GlobalVars.REGIONSIZE + 5)
             offsetYBar.Value = val
             offsetYText.Text = val
 
@@ -1039,7 +1039,7 @@ Partial Public Class Form1
         If e.Button = Windows.Forms.MouseButtons.Left Then
             Dim an = GlobalVars.as_selected_animation
             If GlobalVars.as_animation_count_Buffer(an) > 0 Then
-                Dim fl As Integer = (an * 64) + as_frames_VScrollBar.Value
+                Dim fl As Integer = (an * GlobalVars.MAX_FRAMESPERANIM) + as_frames_VScrollBar.Value
                 Dim yy As Integer
                 Dim pos As Point = as_frames_Surface.PointToClient(Cursor.Position)
                 yy = pos.Y
@@ -1047,7 +1047,7 @@ Partial Public Class Form1
                 region = GlobalVars.as_animation_frame_Buffer(fl)
                 Dim n As Integer = 0
 
-                Dim yp As Integer = GlobalVars.as_atlas_regions(region * 6 + 3)
+                Dim yp As Integer = GlobalVars.as_atlas_regions(region * GlobalVars.REGIONSIZE + 3)
                 Do
                     If (yy < yp) Then
                         Exit Do
@@ -1060,7 +1060,7 @@ Partial Public Class Form1
 
 
                     region = GlobalVars.as_animation_frame_Buffer(fl + n)
-                    yp = yp + GlobalVars.as_atlas_regions(region * 6 + 3) + 1
+                    yp = yp + GlobalVars.as_atlas_regions(region * GlobalVars.REGIONSIZE + 3) + 1
                 Loop While yy >= yp
 
                 n += as_frames_VScrollBar.Value
@@ -1072,11 +1072,11 @@ Partial Public Class Form1
                 GlobalVars.as_selected_frame = n
                 as_selected_frame_Label.Text = CType(GlobalVars.as_selected_frame + 1, String) + "/" + CType(GlobalVars.as_animation_count_Buffer(an), String)
                 Dim ox, oy As Integer
-                region = GlobalVars.as_animation_frame_Buffer((an * 64) + n)
-                ox = GlobalVars.as_atlas_regions(region * 6 + 4)
+                region = GlobalVars.as_animation_frame_Buffer((an * GlobalVars.MAX_FRAMESPERANIM) + n)
+                ox = GlobalVars.as_atlas_regions(region * GlobalVars.REGIONSIZE + 4)
                 offsetXBar.Value = ox
                 offsetXText.Text = ox
-                oy = GlobalVars.as_atlas_regions(region * 6 + 5)
+                oy = GlobalVars.as_atlas_regions(region * GlobalVars.REGIONSIZE + 5)
                 offsetYBar.Value = oy
                 offsetYText.Text = oy
 
@@ -1123,22 +1123,22 @@ Partial Public Class Form1
 
 
                     ' Slot of the first visible frame: the animation's block plus the scroll top.
-                    fx = an * 64 + as_frames_VScrollBar.Value
+                    fx = an * GlobalVars.MAX_FRAMESPERANIM + as_frames_VScrollBar.Value
 
                     Dim yp As Integer = 0
                     For i = 0 To GlobalVars.as_visible_frames_count - 1
                         v = GlobalVars.as_animation_frame_Buffer(fx + i)
 
-                        ix = GlobalVars.as_atlas_regions(v * 6 + 0)
-                        y = GlobalVars.as_atlas_regions(v * 6 + 1)
-                        iw = clamp(GlobalVars.as_atlas_regions(v * 6 + 2), 0, 256)
-                        ih = clamp(GlobalVars.as_atlas_regions(v * 6 + 3), 0, 256)
+                        ix = GlobalVars.as_atlas_regions(v * GlobalVars.REGIONSIZE + 0)
+                        y = GlobalVars.as_atlas_regions(v * GlobalVars.REGIONSIZE + 1)
+                        iw = clamp(GlobalVars.as_atlas_regions(v * GlobalVars.REGIONSIZE + 2), 0, 256)
+                        ih = clamp(GlobalVars.as_atlas_regions(v * GlobalVars.REGIONSIZE + 3), 0, 256)
                         src = New Rectangle(ix, y, iw, ih)
                         dest = New Rectangle(0, yp, iw, ih)
                         e.Graphics.DrawImage(GlobalVars.as_atlas_image, dest, src, GraphicsUnit.Pixel)
                         ' The row step uses the unclamped height, which keeps rows aligned with
                         ' the hit test in the MouseUp handler.
-                        yp = yp + GlobalVars.as_atlas_regions(v * 6 + 3) + 1
+                        yp = yp + GlobalVars.as_atlas_regions(v * GlobalVars.REGIONSIZE + 3) + 1
 
                     Next
 
@@ -1151,26 +1151,26 @@ Partial Public Class Form1
 
                         v = as_frames_VScrollBar.Value
 
-                        y = GlobalVars.as_atlas_regions(GlobalVars.as_animation_frame_Buffer(an * 64 + v) * 6 + 3)
+                        y = GlobalVars.as_atlas_regions(GlobalVars.as_animation_frame_Buffer(an * GlobalVars.MAX_FRAMESPERANIM + v) * GlobalVars.REGIONSIZE + 3)
                         Do
                             P1.Y = y
                             P2.Y = y
                             e.Graphics.DrawLine(GlobalVars.gridPen, P1, P2)
                             v = v + 1
                             remaining -= 1
-                            y = y + GlobalVars.as_atlas_regions(GlobalVars.as_animation_frame_Buffer(an * 64 + v) * 6 + 3) + 1
+                            y = y + GlobalVars.as_atlas_regions(GlobalVars.as_animation_frame_Buffer(an * GlobalVars.MAX_FRAMESPERANIM + v) * GlobalVars.REGIONSIZE + 3) + 1
                         Loop Until y > as_frames_Surface.Height Or remaining <= 1
                     End If
 
                     yp = 0
                     For i = as_frames_VScrollBar.Value To GlobalVars.as_selected_frame - 1
-                        v = GlobalVars.as_animation_frame_Buffer(an * 64 + i)
-                        yp = yp + GlobalVars.as_atlas_regions(v * 6 + 3) + 1
+                        v = GlobalVars.as_animation_frame_Buffer(an * GlobalVars.MAX_FRAMESPERANIM + i)
+                        yp = yp + GlobalVars.as_atlas_regions(v * GlobalVars.REGIONSIZE + 3) + 1
                     Next
-                    v = GlobalVars.as_animation_frame_Buffer(an * 64 + GlobalVars.as_selected_frame)
+                    v = GlobalVars.as_animation_frame_Buffer(an * GlobalVars.MAX_FRAMESPERANIM + GlobalVars.as_selected_frame)
 
-                    iw = clamp(GlobalVars.as_atlas_regions(v * 6 + 2), 0, 256)
-                    ih = clamp(GlobalVars.as_atlas_regions(v * 6 + 3), 0, 256)
+                    iw = clamp(GlobalVars.as_atlas_regions(v * GlobalVars.REGIONSIZE + 2), 0, 256)
+                    ih = clamp(GlobalVars.as_atlas_regions(v * GlobalVars.REGIONSIZE + 3), 0, 256)
 
                     dest = New Rectangle(0, yp, iw, ih)
                     e.Graphics.FillRectangle(hilight_brush, dest)
@@ -1210,12 +1210,12 @@ Partial Public Class Form1
 
 
 
-        Dim region = GlobalVars.as_animation_frame_Buffer(GlobalVars.as_selected_animation * 64 + GlobalVars.as_selected_frame)
-        Dim val As Integer = GlobalVars.as_atlas_regions(region * 6 + 4)
+        Dim region = GlobalVars.as_animation_frame_Buffer(GlobalVars.as_selected_animation * GlobalVars.MAX_FRAMESPERANIM + GlobalVars.as_selected_frame)
+        Dim val As Integer = GlobalVars.as_atlas_regions(region * GlobalVars.REGIONSIZE + 4)
         offsetXBar.Value = val
         offsetXText.Text = val
 
-        val = GlobalVars.as_atlas_regions(region * 6 + 5)
+        val = GlobalVars.as_atlas_regions(region * GlobalVars.REGIONSIZE + 5)
         offsetYBar.Value = val
         offsetYText.Text = val
 
@@ -1290,12 +1290,12 @@ Partial Public Class Form1
         as_selected_frame_Label.Text = CType(selected + 1, String) + "/" + CType(GlobalVars.as_animation_count_Buffer(an), String)
 
         ' From here, selected holds a region index, not a frame index.
-        selected = GlobalVars.as_animation_frame_Buffer(an * 64 + selected)
+        selected = GlobalVars.as_animation_frame_Buffer(an * GlobalVars.MAX_FRAMESPERANIM + selected)
 
-        Dim offset As Integer = GlobalVars.as_atlas_regions(selected * 6 + 4)
+        Dim offset As Integer = GlobalVars.as_atlas_regions(selected * GlobalVars.REGIONSIZE + 4)
         offsetXBar.Value = offset
         offsetXText.Text = offset
-        offset = GlobalVars.as_atlas_regions(selected * 6 + 5)
+        offset = GlobalVars.as_atlas_regions(selected * GlobalVars.REGIONSIZE + 5)
         offsetYBar.Value = offset
         offsetYText.Text = offset
 
@@ -1315,12 +1315,12 @@ Partial Public Class Form1
         GlobalVars.as_selected_frame = selected
         as_selected_frame_Label.Text = "1/" + CType(GlobalVars.as_animation_count_Buffer(an), String)
 
-        selected = GlobalVars.as_animation_frame_Buffer(an * 64 + selected)
+        selected = GlobalVars.as_animation_frame_Buffer(an * GlobalVars.MAX_FRAMESPERANIM + selected)
 
-        offset = GlobalVars.as_atlas_regions(selected * 6 + 4)
+        offset = GlobalVars.as_atlas_regions(selected * GlobalVars.REGIONSIZE + 4)
         offsetXBar.Value = offset
         offsetXText.Text = offset
-        offset = GlobalVars.as_atlas_regions(selected * 6 + 5)
+        offset = GlobalVars.as_atlas_regions(selected * GlobalVars.REGIONSIZE + 5)
         offsetYBar.Value = offset
         offsetYText.Text = offset
 
@@ -1343,11 +1343,11 @@ Partial Public Class Form1
         GlobalVars.as_selected_frame = selected
         as_selected_frame_Label.Text = CType(selected + 1, String) + "/" + CType(GlobalVars.as_animation_count_Buffer(an), String)
 
-        selected = GlobalVars.as_animation_frame_Buffer(an * 64 + selected)
-        offset = GlobalVars.as_atlas_regions(selected * 6 + 4)
+        selected = GlobalVars.as_animation_frame_Buffer(an * GlobalVars.MAX_FRAMESPERANIM + selected)
+        offset = GlobalVars.as_atlas_regions(selected * GlobalVars.REGIONSIZE + 4)
         offsetXBar.Value = offset
         offsetXText.Text = offset
-        offset = GlobalVars.as_atlas_regions(selected * 6 + 5)
+        offset = GlobalVars.as_atlas_regions(selected * GlobalVars.REGIONSIZE + 5)
         offsetYBar.Value = offset
         offsetYText.Text = offset
 
@@ -1380,11 +1380,11 @@ Partial Public Class Form1
         GlobalVars.as_selected_frame = selected
         as_selected_frame_Label.Text = CType(selected + 1, String) + "/" + CType(GlobalVars.as_animation_count_Buffer(an), String)
 
-        selected = GlobalVars.as_animation_frame_Buffer(an * 64 + selected)
-        offset = GlobalVars.as_atlas_regions(selected * 6 + 4)
+        selected = GlobalVars.as_animation_frame_Buffer(an * GlobalVars.MAX_FRAMESPERANIM + selected)
+        offset = GlobalVars.as_atlas_regions(selected * GlobalVars.REGIONSIZE + 4)
         offsetXBar.Value = offset
         offsetXText.Text = offset
-        offset = GlobalVars.as_atlas_regions(selected * 6 + 5)
+        offset = GlobalVars.as_atlas_regions(selected * GlobalVars.REGIONSIZE + 5)
         offsetYBar.Value = offset
         offsetYText.Text = offset
         as_frames_Surface.Invalidate()
@@ -1417,11 +1417,11 @@ Partial Public Class Form1
         GlobalVars.as_selected_frame = selected
         as_selected_frame_Label.Text = CType(selected + 1, String) + "/" + CType(GlobalVars.as_animation_count_Buffer(an), String)
 
-        selected = GlobalVars.as_animation_frame_Buffer(an * 64 + selected)
-        offset = GlobalVars.as_atlas_regions(selected * 6 + 4)
+        selected = GlobalVars.as_animation_frame_Buffer(an * GlobalVars.MAX_FRAMESPERANIM + selected)
+        offset = GlobalVars.as_atlas_regions(selected * GlobalVars.REGIONSIZE + 4)
         offsetXBar.Value = offset
         offsetXText.Text = offset
-        offset = GlobalVars.as_atlas_regions(selected * 6 + 5)
+        offset = GlobalVars.as_atlas_regions(selected * GlobalVars.REGIONSIZE + 5)
         offsetYBar.Value = offset
         offsetYText.Text = offset
 
@@ -1437,19 +1437,19 @@ Partial Public Class Form1
         If GlobalVars.as_atlas_loaded = True Then
             Dim an = GlobalVars.as_selected_animation
             If GlobalVars.as_animation_count_Buffer(an) > 0 Then
-                Dim ar As Integer = (an * 64) + GlobalVars.as_playback_counter
+                Dim ar As Integer = (an * GlobalVars.MAX_FRAMESPERANIM) + GlobalVars.as_playback_counter
                 Dim ta As Integer = GlobalVars.as_animation_frame_Buffer(ar)
                 Dim ox, oy As Integer
                 Dim dest As Rectangle
                 Dim src As Rectangle
                 Dim ix, iy, iw, ih As Integer
 
-                ix = GlobalVars.as_atlas_regions(ta * 6 + 0)
-                iy = GlobalVars.as_atlas_regions(ta * 6 + 1)
-                iw = clamp(GlobalVars.as_atlas_regions(ta * 6 + 2), 0, 256)
-                ih = clamp(GlobalVars.as_atlas_regions(ta * 6 + 3), 0, 256)
-                ox = GlobalVars.as_atlas_regions(ta * 6 + 4)
-                oy = GlobalVars.as_atlas_regions(ta * 6 + 5)
+                ix = GlobalVars.as_atlas_regions(ta * GlobalVars.REGIONSIZE + 0)
+                iy = GlobalVars.as_atlas_regions(ta * GlobalVars.REGIONSIZE + 1)
+                iw = clamp(GlobalVars.as_atlas_regions(ta * GlobalVars.REGIONSIZE + 2), 0, 256)
+                ih = clamp(GlobalVars.as_atlas_regions(ta * GlobalVars.REGIONSIZE + 3), 0, 256)
+                ox = GlobalVars.as_atlas_regions(ta * GlobalVars.REGIONSIZE + 4)
+                oy = GlobalVars.as_atlas_regions(ta * GlobalVars.REGIONSIZE + 5)
 
                 src = New Rectangle(ix, iy, iw, ih)
                 ' Example: a 256 surface, a 64x48 region, and offsets (4, -2) give x = 128 - 32 +
@@ -1487,7 +1487,7 @@ Partial Public Class Form1
 
                 Dim a As Integer = 0
                 Dim dx As Integer = 0
-                For i = 0 To 127
+                For i = 0 To GlobalVars.MAX_ANIMATIONS - 1
                     If GlobalVars.as_animation_count_Buffer(i) > 0 Then
                         sb.Length = 0
 
@@ -1496,7 +1496,7 @@ Partial Public Class Form1
                         ' so a name must not contain ',' or '=' to read back in the same columns.
                         sb.Append("ANIMATION=" + CType(i, String) + "," & as_animations_List.Items(i) & "," & CType(GlobalVars.as_animation_loop_Buffer(i), String) & "," & CStr(GlobalVars.as_animation_speed_Buffer(i)) & "," & CStr(GlobalVars.as_animation_count_Buffer(i)) & ",")
 
-                        dx = i * 64
+                        dx = i * GlobalVars.MAX_FRAMESPERANIM
                         For a = 0 To GlobalVars.as_animation_count_Buffer(i) - 1
                             ' Frame values are 0-based region indices here; the JSON export writes
                             ' them 1-based.
@@ -1511,8 +1511,8 @@ Partial Public Class Form1
                     sb.Length = 0
                     sb.Append("REGION=")
 
-                    For ix = 0 To 5
-                        sb.Append(CType(GlobalVars.as_atlas_regions(ix + (i * 6)), String) + ",")
+                    For ix = 0 To GlobalVars.REGIONSIZE - 1
+                        sb.Append(CType(GlobalVars.as_atlas_regions(ix + (i * GlobalVars.REGIONSIZE)), String) + ",")
                     Next
                     myfile.WriteLine(sb)
                 Next
@@ -1561,7 +1561,7 @@ Partial Public Class Form1
                 Dim region() As Integer
                 Dim reg_index = 0
                 For i = 0 To GlobalVars.as_region_count - 1
-                    reg_index = i * 6
+                    reg_index = i * GlobalVars.REGIONSIZE
                     ReDim region(5)
                     region(0) = GlobalVars.as_atlas_regions(reg_index)
                     region(1) = GlobalVars.as_atlas_regions(reg_index + 1)
@@ -1581,9 +1581,9 @@ Partial Public Class Form1
                 Dim ix As Integer
                 Dim ca As New ArrayList()
 
-                For ix = 0 To 127
+                For ix = 0 To GlobalVars.MAX_ANIMATIONS - 1
                     If GlobalVars.as_animation_count_Buffer(ix) > 0 Then
-                        reg_index = ix * 64
+                        reg_index = ix * GlobalVars.MAX_FRAMESPERANIM
                         Dim animation As New animation()
 
                         animation.id = ix
@@ -1644,7 +1644,7 @@ Partial Public Class Form1
                 ' Every animation is reset first, so animations missing from the file come back
                 ' empty, non-looping, at speed 1, and named by index.
                 as_animations_List.Items.Clear()
-                For ia = 0 To 127
+                For ia = 0 To GlobalVars.MAX_ANIMATIONS - 1
                     GlobalVars.as_animation_count_Buffer(ia) = 0
                     GlobalVars.as_animation_loop_Buffer(ia) = False
                     GlobalVars.as_animation_speed_Buffer(ia) = 1
@@ -1670,7 +1670,7 @@ Partial Public Class Form1
                             curline = vals(1)
                             vals = curline.Split(New Char() {","c})
                             index = CInt(vals(0))
-                            sparent = index * 64
+                            sparent = index * GlobalVars.MAX_FRAMESPERANIM
                             as_animations_List.Items(index) = vals(1)
                             GlobalVars.as_animation_loop_Buffer(index) = Boolean.Parse(vals(2))
                             ' CByte raises OverflowException above 255; the handler below shows it
@@ -1688,7 +1688,7 @@ Partial Public Class Form1
 
                             ' Region position comes from line order, not from any index in the
                             ' line.
-                            regionIndex = val * 6
+                            regionIndex = val * GlobalVars.REGIONSIZE
                             GlobalVars.as_atlas_regions(regionIndex + 0) = CShort(Int32.Parse(vals(0)))
                             GlobalVars.as_atlas_regions(regionIndex + 1) = CShort(Int32.Parse(vals(1)))
                             GlobalVars.as_atlas_regions(regionIndex + 2) = CShort(Int32.Parse(vals(2)))
