@@ -344,15 +344,15 @@ Partial Public Class Form1
     Private Sub as__paint_atlas_surface(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles as_atlas_Surface.Paint
 
         If GlobalVars.as_atlas_loaded = True Then
-            Dim det As Rectangle
+            Dim dest As Rectangle
             ' Example: as_grid_size 5 gives 2 << 5 = 64, which matches the "Grid 64 x 64" label.
             Dim len As Integer = 2 << as_grid_size
 
             ' The source window starts at the scroll position times 64 pixels, the same unit the
             ' scrollbars were sized in.
             Dim win_Rect As New Rectangle(as_atlas_HScrollBar.Value * 64, as_atlas_VScrollBar.Value * 64, as_atlas_Surface.Width, as_atlas_Surface.Height)
-            det = New Rectangle(0, 0, as_atlas_Surface.Width, as_atlas_Surface.Height)
-            e.Graphics.DrawImage(GlobalVars.as_atlas_image, det, win_Rect, GraphicsUnit.Pixel)
+            dest = New Rectangle(0, 0, as_atlas_Surface.Width, as_atlas_Surface.Height)
+            e.Graphics.DrawImage(GlobalVars.as_atlas_image, dest, win_Rect, GraphicsUnit.Pixel)
 
             Dim P1 As Point = New Point(0, 0)
             Dim P2 As Point = New Point(0, as_atlas_Surface.Height)
@@ -701,17 +701,17 @@ Partial Public Class Form1
                             y += GlobalVars.as_atlas_regions(ty * GlobalVars.REGIONSIZE + 3) + 1
                         Loop Until y > as_regions_Surface.Height Or textureCount <= 1
                         'HILIGHT
-                        Dim epp As Integer = 0
+                        Dim highlightY As Integer = 0
                         ' The highlight y is the sum of the row heights from the scroll top up to
                         ' the selected region.
-                        For attp As Integer = as_regions_VScrollBar.Value To GlobalVars.as_selected_region - 1
-                            epp = epp + GlobalVars.as_atlas_regions(attp * GlobalVars.REGIONSIZE + 3) + 1
+                        For region As Integer = as_regions_VScrollBar.Value To GlobalVars.as_selected_region - 1
+                            highlightY = highlightY + GlobalVars.as_atlas_regions(region * GlobalVars.REGIONSIZE + 3) + 1
                         Next
 
                         w = clamp(GlobalVars.as_atlas_regions(GlobalVars.as_selected_region * GlobalVars.REGIONSIZE + 2), 0, 256)
                         h = clamp(GlobalVars.as_atlas_regions(GlobalVars.as_selected_region * GlobalVars.REGIONSIZE + 3), 0, 256)
 
-                        dest = New Rectangle(0, epp, w, h)
+                        dest = New Rectangle(0, highlightY, w, h)
                         e.Graphics.FillRectangle(hilight_brush, dest)
 
                     End If
@@ -1437,19 +1437,19 @@ Partial Public Class Form1
         If GlobalVars.as_atlas_loaded = True Then
             Dim an = GlobalVars.as_selected_animation
             If GlobalVars.as_animation_count_Buffer(an) > 0 Then
-                Dim ar As Integer = (an * GlobalVars.MAX_FRAMESPERANIM) + GlobalVars.as_playback_counter
-                Dim ta As Integer = GlobalVars.as_animation_frame_Buffer(ar)
+                Dim slot As Integer = (an * GlobalVars.MAX_FRAMESPERANIM) + GlobalVars.as_playback_counter
+                Dim region As Integer = GlobalVars.as_animation_frame_Buffer(slot)
                 Dim ox, oy As Integer
                 Dim dest As Rectangle
                 Dim src As Rectangle
                 Dim ix, iy, iw, ih As Integer
 
-                ix = GlobalVars.as_atlas_regions(ta * GlobalVars.REGIONSIZE + 0)
-                iy = GlobalVars.as_atlas_regions(ta * GlobalVars.REGIONSIZE + 1)
-                iw = clamp(GlobalVars.as_atlas_regions(ta * GlobalVars.REGIONSIZE + 2), 0, 256)
-                ih = clamp(GlobalVars.as_atlas_regions(ta * GlobalVars.REGIONSIZE + 3), 0, 256)
-                ox = GlobalVars.as_atlas_regions(ta * GlobalVars.REGIONSIZE + 4)
-                oy = GlobalVars.as_atlas_regions(ta * GlobalVars.REGIONSIZE + 5)
+                ix = GlobalVars.as_atlas_regions(region * GlobalVars.REGIONSIZE + 0)
+                iy = GlobalVars.as_atlas_regions(region * GlobalVars.REGIONSIZE + 1)
+                iw = clamp(GlobalVars.as_atlas_regions(region * GlobalVars.REGIONSIZE + 2), 0, 256)
+                ih = clamp(GlobalVars.as_atlas_regions(region * GlobalVars.REGIONSIZE + 3), 0, 256)
+                ox = GlobalVars.as_atlas_regions(region * GlobalVars.REGIONSIZE + 4)
+                oy = GlobalVars.as_atlas_regions(region * GlobalVars.REGIONSIZE + 5)
 
                 src = New Rectangle(ix, iy, iw, ih)
                 ' Example: a 256 surface, a 64x48 region, and offsets (4, -2) give x = 128 - 32 +
@@ -1547,10 +1547,10 @@ Partial Public Class Form1
                 Dim myfile As StreamWriter = File.CreateText(as_filename)
                 Dim sb As StringBuilder = New StringBuilder
 
-                Dim ftl As Boolean = True
+                Dim vertical As Boolean = True
 
                 ' options.vertical is false only when sliceDirection is 1.
-                If GlobalVars.sliceDirection = 1 Then ftl = False
+                If GlobalVars.sliceDirection = 1 Then vertical = False
 
 
 
@@ -1576,7 +1576,7 @@ Partial Public Class Form1
 
 
                 ' tw and th are always written as 64, whatever slice size was used.
-                sb.Append("{""regions"":" + js.Serialize(regions) + ",""options"":{""tw"":64,""th"":64,""vertical"":" + ftl.ToString.ToLower + "},""animations"":{")
+                sb.Append("{""regions"":" + js.Serialize(regions) + ",""options"":{""tw"":64,""th"":64,""vertical"":" + vertical.ToString.ToLower + "},""animations"":{")
 
                 Dim ix As Integer
                 Dim ca As New ArrayList()
@@ -1653,7 +1653,7 @@ Partial Public Class Form1
 
                 Dim vals() As String
 
-                Dim sparent As Integer
+                Dim firstSlot As Integer
                 Dim index As Integer
                 Dim td As Integer
 
@@ -1670,7 +1670,7 @@ Partial Public Class Form1
                             curline = vals(1)
                             vals = curline.Split(New Char() {","c})
                             index = CInt(vals(0))
-                            sparent = index * GlobalVars.MAX_FRAMESPERANIM
+                            firstSlot = index * GlobalVars.MAX_FRAMESPERANIM
                             as_animations_List.Items(index) = vals(1)
                             GlobalVars.as_animation_loop_Buffer(index) = Boolean.Parse(vals(2))
                             ' CByte raises OverflowException above 255; the handler below shows it
@@ -1679,7 +1679,7 @@ Partial Public Class Form1
                             GlobalVars.as_animation_count_Buffer(index) = CByte(Int32.Parse(vals(4)))
                             'animation loop speed count params precede the frames
                             For td = 0 To CInt(vals(4)) - 1
-                                GlobalVars.as_animation_frame_Buffer(sparent + td) = CShort(Int32.Parse(vals(5 + td)))
+                                GlobalVars.as_animation_frame_Buffer(firstSlot + td) = CShort(Int32.Parse(vals(5 + td)))
                             Next
 
                         Case "REGION"
