@@ -175,7 +175,7 @@ Partial Public Class Form1
 #End Region
 #Region "UTILITY"
     '**************************************************************************
-    'File Utilties
+    'File Utilities
     '**************************************************************************
     Public Function ExtractFileName(ByVal PathFileName As String) As String
 
@@ -317,7 +317,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
-        'flow size up
+        'grid size up
         Dim n As Integer = as_grid_size + 1
         ' Cycles the exponent through 2 to 7; the paint handler turns it into 2 << n pixels. Going
         ' past 7 wraps back to 2 (8 x 8).
@@ -572,7 +572,7 @@ Partial Public Class Form1
 
 
     ''' <summary>
-    ''' Rebuilds the row positions from region 0 and resets the scroll to the top. The sliceers call
+    ''' Rebuilds the row positions from region 0 and resets the scroll to the top. The slicers call
     ''' it after rewriting the region array.
     ''' </summary>
     Private Sub as__recalculate_visible_regions()
@@ -987,7 +987,7 @@ Partial Public Class Form1
                 as_animation_loops_CheckBox.Checked = False
             End If
 
-            'Set the value wihtout triggering event
+            'Set the value without triggering event
             speedBar.Value = GlobalVars.as_animation_speed_Buffer(cur)
             speedText.Text = CStr(speedBar.Value)
 
